@@ -143,7 +143,7 @@ Module ENCRYP
         PosNum = 1
         PosBeg = 0
         For I = 1 To NumToFind
-            PosBeg = InStr(PosBeg + 1, InString, CharToFind)
+            PosBeg = InStr(CInt(PosBeg + 1), InString, CharToFind)
             If PosBeg = 0 Then
                 PosBeg = 0
                 Exit For
