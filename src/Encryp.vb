@@ -40,7 +40,7 @@ Module ENCRYP
                 SrcAsc = (Asc(Mid(Src, SrcPos, 1)) + OffSet) Mod 255
                 If KeyPos < KeyLen Then KeyPos = KeyPos + 1 Else KeyPos = 1
                 SrcAsc = SrcAsc Xor Asc(Mid(Key, KeyPos, 1))
-                Dest = Dest & Format(Hex(SrcAsc), "@@")
+                Dest = Dest & Right(" " & Hex(SrcAsc), 2)
                 OffSet = SrcAsc
             Next SrcPos
         ElseIf Action = "D" Then

@@ -27,17 +27,17 @@ Public Class FRM_AutoActivate
         If Len(TXT_AFTSiteKey.Text) < 26 Then
             MsgBox("SiteKey must be 26 charcters")
         Else
-            Me.Hide()
+            Me.Close()
         End If
 
     End Sub
 
     Private Sub BTN_Cancel_Click(sender As Object, e As EventArgs) Handles BTN_Cancel.Click
 
-        ' The cleared key tells the caller the user cancelled; Hide keeps the form alive so it can
+        ' The cleared key tells the caller the user cancelled; Close only hides a dialog, so it can
         ' be read.
         TXT_AFTSiteKey.Text = ""
-        Me.Hide()
+        Me.Close()
 
     End Sub
 End Class

@@ -38,6 +38,56 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Sub Activate_SendsTheClfSiteKeyWhenItsSiteCodeIsTheFolders()
+        Dim folder As String = LicenceFolder(NewFolder("licence"))
+        Dim main As FRM_CrypKeyManager = StartProgram()
+        main.GetSiteCode(folder)
+        WriteClf(folder, main.TXT_SiteCode.Text, "ABCDEFGHIJKLMNOPQRSTUVWXYZ", "LICENSE-7")
+        main.TXT_SourcePath.Text = folder
+        Using answers As New Answerer()
+            main.BTN_Activate.PerformClick()
+            Assert.Equal({"Site Key not saved - " & New CrypKeyCOM7Lib.CrypKeySDK7().ExplainErr(CrypKeyCOM7Lib.CKExplainEnum.CKSiteKeyError, -3)}, answers.Said)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub Activate_AsksForASiteKeyOfAtLeast26CharactersWhenTheClfSiteCodeDiffers()
+        Dim folder As String = LicenceFolder(NewFolder("licence"))
+        WriteClf(folder, "1111 2222", "ABCDEFGHIJKLMNOPQRSTUVWXYZ", "LICENSE-7")
+        Dim main As FRM_CrypKeyManager = StartProgram()
+        Dim shown As String = ""
+        Dim message As String = ""
+        Using answers As New Answerer(
+                Function(f)
+                    Dim dlg As FRM_AutoActivate = CType(f, FRM_AutoActivate)
+                    shown = String.Join("|", dlg.TXT_CurrentPath.Text, dlg.TXT_SiteCode.Text, dlg.TXT_CurrentPathSiteCode.Text, dlg.TXT_LicenseID.Text)
+                    dlg.TXT_AFTSiteKey.Text = "TOO SHORT"
+                    Return dlg.BTN_OK
+                End Function,
+                Function(f)
+                    CType(f, FRM_AutoActivate).TXT_AFTSiteKey.Text = "12345678901234567890123456"
+                    Return CType(f, FRM_AutoActivate).BTN_OK
+                End Function)
+            main.SaveSiteKeyFromPath(folder, message)
+            Assert.Equal({"SiteKey must be 26 charcters"}, answers.Said)
+        End Using
+        Assert.Equal(String.Join("|", folder, "1111 2222", CrypKeyModule.gSiteCode, "LICENSE-7"), shown)
+        Assert.StartsWith("Site Key not saved - ", message)
+        Assert.True(main.Enabled)
+    End Sub
+
+    <Fact>
+    Sub Activate_CancelledSiteKeySavesNothing()
+        Dim folder As String = LicenceFolder(NewFolder("licence"))
+        Dim main As FRM_CrypKeyManager = StartProgram()
+        Dim message As String = ""
+        Using New Answerer(Function(f) CType(f, FRM_AutoActivate).BTN_Cancel)
+            main.SaveSiteKeyFromPath(folder, message)
+        End Using
+        Assert.Equal("No Site Key was entered; nothing was saved.", message)
+    End Sub
+
+    <Fact>
     Sub ModuleInfo_ShowsTheRefusedLicenceAndWhy()
         Dim main As FRM_CrypKeyManager = StartProgram()
         main.TXT_SourcePath.Text = LicenceFolder(NewFolder("licence"))
