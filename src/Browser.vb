@@ -121,7 +121,13 @@ Module Browser
     Public Function BrowseForFolder(ByVal lngCSIdl As Long, ByVal lngBifFlags As Long, ByRef strFolder As String, Optional ByVal strTitle As String = "Select Folder", Optional ByVal hWnd As Long = 0, Optional strStartLoc As String = "") As Long
 
         mstrStartPath = strStartLoc
-
+        ' Shell32's dialog can't run under Mono, so Windows Forms' folder dialog stands in for it.
+        Dim dlgFolder As New FolderBrowserDialog
+        dlgFolder.Description = strTitle
+        dlgFolder.SelectedPath = strStartLoc
+        If dlgFolder.ShowDialog() <> DialogResult.OK Then Return conErrorExtendedError
+        strFolder = dlgFolder.SelectedPath
+        Return conNoError
 
     End Function
 

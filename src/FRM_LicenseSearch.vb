@@ -25,8 +25,8 @@ Public Class FRM_LicenseSearch
             lexists = True
             ' Collection is 1-based, so grid row 0 reads item 1.
             sfilename = vCol.Item(i1 + 1).ToString
-            ' Column 0 of row 0 is the value LoadPath, BTN_Activate and BTN_Update read.
-            GRD_Diag.Item(0, i1).Value = spath
+            ' Column 0 of the selected row is the value LoadPath, BTN_Activate and BTN_Update read.
+            GRD_Diag.Item(0, i1).Value = sfilename
             GRD_Diag.Item(1, i1).Value = "Yes"
             TXT_Diag.Text = "Checking..." & sfilename
             ' Lets the text box and grid repaint between folders during a long search.
@@ -89,7 +89,7 @@ Public Class FRM_LicenseSearch
             MsgBox(sCPath & " updated." & vbNewLine & "Please re-start your AFT Application.")
         End If
     End Sub
-    Private Sub Form_Unload(ByVal Cancel As Integer)
+    Private Sub Form_Unload() Handles Me.FormClosing
         If sControlPath = "" Then
         Else
             FRM_CrypKeyManager.Close()
@@ -97,7 +97,7 @@ Public Class FRM_LicenseSearch
     End Sub
     Private Sub GRD_Diag_AfterSelChange(ByVal sender As Object, ByVal e As System.EventArgs) Handles GRD_Diag.SelectionChanged
     End Sub
-    Private Sub GRD_Diag_DblClick()
+    Private Sub GRD_Diag_DblClick() Handles GRD_Diag.CellDoubleClick
         If sControlPath = "" Then
             LoadPath()
         End If
@@ -106,7 +106,7 @@ Public Class FRM_LicenseSearch
         Dim CLPath As String
         ' Any error, such as an empty grid, jumps to SkipIt, and the form still closes.
         On Error GoTo SkipIt
-        CLPath = GRD_Diag.Item(0, 0).Value
+        CLPath = GRD_Diag.CurrentRow.Cells(0).Value
         FRM_CrypKeyManager.TXT_SourcePath.Text = CLPath
         Me.Hide()
         SaveSetting(Application.ProductName, "Paths", "LicenseFileDirectory", CLPath)
@@ -122,7 +122,7 @@ SkipIt:
     End Sub
     Private Sub BTN_Activate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_Activate.Click
         Dim CMessage As String
-        FRM_CrypKeyManager.SaveSiteKeyFromPath(GRD_Diag.Item(0, 0).Value, CMessage)
+        FRM_CrypKeyManager.SaveSiteKeyFromPath(GRD_Diag.CurrentRow.Cells(0).Value, CMessage)
         MsgBox(CMessage)
     End Sub
     Private Sub BTN_Update_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_Update.Click
@@ -134,9 +134,9 @@ SkipIt:
             OpenFileDialog1.InitialDirectory = Application.StartupPath
             OpenFileDialog1.ShowDialog()
             If OpenFileDialog1.FileName = "" Then Exit Sub
-            UpdateControlAFT(OpenFileDialog1.FileName, GRD_Diag.Item(0, 0).Value)
+            UpdateControlAFT(OpenFileDialog1.FileName, GRD_Diag.CurrentRow.Cells(0).Value)
         Else
-            UpdateControlAFT(sControlPath & "\control.aft", GRD_Diag.Item(0, 0).Value)
+            UpdateControlAFT(sControlPath & "\control.aft", GRD_Diag.CurrentRow.Cells(0).Value)
             Me.Close()
         End If
     End Sub

@@ -18,7 +18,7 @@ Public Class FileSearch
 
         For Each fiCurrent In diFolder.GetFiles
             If UCase(Trim(strSearchFiles)) = UCase(Trim(fiCurrent.Name)) Then
-                Call m_colResults.Add(diFolder.Parent, fiCurrent.DirectoryName)
+                Call m_colResults.Add(fiCurrent.DirectoryName, fiCurrent.DirectoryName)
             End If
         Next
 

@@ -14,6 +14,19 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Sub Browse_PutsThePickedFolderInSavesItAndReadsItsSiteCode()
+        Dim folder As String = LicenceFolder(NewFolder("licence"))
+        Dim main As FRM_CrypKeyManager = StartProgram()
+        main.TXT_SourcePath.Text = folder
+        Using New Answerer(Function(f) TryCast(f.AcceptButton, Button))
+            main.BTN_Browse.PerformClick()
+        End Using
+        Assert.Equal(folder, main.TXT_SourcePath.Text)
+        Assert.Equal(folder, GetSetting(ProductName, "Paths", "LicenseFileDirectory"))
+        Assert.NotEqual("", main.TXT_SiteCode.Text)
+    End Sub
+
+    <Fact>
     Sub SiteCode_IsShownKeptAndWrittenToCK_SiteCode()
         Dim main As FRM_CrypKeyManager = StartProgram()
         main.TXT_SourcePath.Text = LicenceFolder(NewFolder("licence"))
@@ -85,6 +98,23 @@ Public Class MainWindowTests
             main.SaveSiteKeyFromPath(folder, message)
         End Using
         Assert.Equal("No Site Key was entered; nothing was saved.", message)
+    End Sub
+
+    <Fact>
+    Sub ControlFolderStart_UpdatesItsControlAftAndClosesTheProgram()
+        Dim app As String = NewFolder("app")
+        Dim licence As String = LicenceFolder(Path.Combine(app, "licence"))
+        File.WriteAllText(Path.Combine(app, "control.aft"), "[SEARCH PATHS]" & vbCrLf & "CrypKeyPath = C:\old" & vbCrLf)
+        Using answers As New Answerer()
+            Dim main As FRM_CrypKeyManager = StartProgram(app)
+            Dim search As FRM_LicenseSearch = Forms.FRM_LicenseSearch
+            Assert.True(search.Visible)
+            search.BTN_Update.PerformClick()
+            Assert.Contains("Please re-start", answers.Said.Last())
+            Assert.True(main.IsDisposed)
+        End Using
+        Dim lines As String() = File.ReadAllLines(Path.Combine(app, "control.aft"))
+        Assert.Equal({"[SEARCH PATHS]", "CrypKeyPath = " & licence}, lines.Where(Function(l) l <> ""))
     End Sub
 
     <Fact>
