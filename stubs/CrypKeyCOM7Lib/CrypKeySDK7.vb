@@ -28,7 +28,6 @@ Namespace CrypKeyCOM7Lib
         Private Const NOT_AUTHORIZED As Integer = -12
         Private Const SITEKEY_REFUSED As Integer = -3
         Private mLicenseFile As String
-        Private mModuleNum As Integer
 
         Public Function InitCrypKey(ByVal licenseFile As String, ByVal masterKey As String, ByVal userKey As String, ByVal flags As Integer, ByVal timeout As Integer) As Integer
             If Not File.Exists(licenseFile) Then Return LICENSE_FILE_NOT_FOUND
@@ -41,7 +40,6 @@ Namespace CrypKeyCOM7Lib
         End Sub
 
         Public Function SetModuleNum(ByVal moduleNum As Integer) As Integer
-            mModuleNum = moduleNum
             Return 0
         End Function
 
