@@ -117,7 +117,8 @@ Module CrypKeyModule
 
     ''' <summary>
     ''' Resizes sResult to one element per piece. Empty pieces are kept, so "a,,b" split on ","
-    ''' gives {"a", "", "b"}, and a trailing delimiter adds a final "".
+    ''' gives {"a", "", "b"}, and a trailing delimiter adds a final "". An empty delimiter gives the
+    ''' whole string as one piece.
     ''' </summary>
     Public Sub Split _
     (ByVal sString As String, _
@@ -130,7 +131,7 @@ Module CrypKeyModule
         iCounter = 0
         sTempString = sString
 
-        If InStr(sTempString, sDelimiter) > 0 Then
+        If Len(sDelimiter) > 0 AndAlso InStr(sTempString, sDelimiter) > 0 Then
             Do Until InStr(sTempString, sDelimiter) = 0
                 ReDim Preserve sResult(iCounter)
                 sTempResult = Left(sTempString, _
@@ -150,8 +151,9 @@ Module CrypKeyModule
     End Sub
 
     ''' <summary>
-    ''' Each pass replaces the first match and rescans from the start, so replaced text can match
-    ''' again. For example, "aaa" with "aa" replaced by "a" ends as "a".
+    ''' Each pass replaces the next match and rescans after the replacement, so replaced text
+    ''' can't match again. For example, "aaa" with "aa" replaced by "a" ends as "aa". An empty
+    ''' search text replaces nothing.
     ''' </summary>
     Public Function Replace _
     (ByVal originalString As String, _
@@ -159,12 +161,16 @@ Module CrypKeyModule
     ByVal replaceString As String) As String
 
         Dim stmpString As String
+        Dim iStart As Integer
 
         stmpString = originalString
-        Do While InStr(stmpString, findString) > 0
-            stmpString = Left(stmpString, InStr(stmpString, findString) _
+        iStart = 1
+        Do While Len(findString) > 0 AndAlso InStr(iStart, stmpString, findString) > 0
+            iStart = InStr(iStart, stmpString, findString)
+            stmpString = Left(stmpString, iStart _
             - 1) & replaceString & Mid(stmpString, _
-            InStr(stmpString, findString) + Len(findString))
+            iStart + Len(findString))
+            iStart = iStart + Len(replaceString)
         Loop
         Replace = stmpString
     End Function
