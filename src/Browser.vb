@@ -156,14 +156,14 @@ Module Browser
         Else
             strPath = StartFolder
         End If
-        ' Type 1 gives flags 5 (file-system folders only, with status text); type 2 gives 4100.
-        ' Any other type leaves both the folder and the flags at 0.
+        ' Type 1 gives flags 5 (file-system folders only, with status text); type 2 gives 4100
+        ' (computers, with status text). Any other type leaves both the folder and the flags at 0.
         If PathType = 1 Then
             lngCSIDL = CSIDL_DESKTOP
             lngFlag = BIF_RETURNONLYFSDIRS + BIF_STATUSTEXT
         ElseIf PathType = 2 Then
             lngCSIDL = CSIDL_DESKTOP
-            lngFlag = BIF_STATUSTEXT + &H1000
+            lngFlag = BIF_STATUSTEXT + BIF_BROWSEFORCOMPUTER
         End If
 
         lngNF = BrowseForFolder(lngCSIDL, lngFlag, strFolder, strBrowseForFolder, lhWnd, strPath)
