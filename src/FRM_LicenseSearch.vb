@@ -141,19 +141,19 @@ SkipIt:
         End If
     End Sub
     Private Sub BTN_Search_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_Search.Click
-        Dim versunix As String
+        Dim sRootPath As String
         FolderBrowserDialog1.SelectedPath = My.Application.Info.DirectoryPath
         FolderBrowserDialog1.Description = "Select the root path to search for your CrypKey License (Local or network Drive)"
         If FolderBrowserDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            versunix = FolderBrowserDialog1.SelectedPath
+            sRootPath = FolderBrowserDialog1.SelectedPath
         End If
-        ' Cancel leaves versunix as Nothing, which VB compares equal to "".
-        If versunix = "" Then Exit Sub
+        ' Cancel leaves sRootPath as Nothing, which VB compares equal to "".
+        If sRootPath = "" Then Exit Sub
         ' Removing from the end keeps the remaining row indexes valid.
         For i As Integer = GRD_Diag.RowCount - 1 To 0 Step -1
             GRD_Diag.Rows.RemoveAt(i)
         Next
-        RunDiagnostics(versunix, sControlPath)
+        RunDiagnostics(sRootPath, sControlPath)
     End Sub
     Private Sub GRD_Diag_CellContentClick(ByVal sender As System.Object, _
     ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) _
