@@ -133,13 +133,7 @@ Module Browser
 
     Public Function GetPathString(PathType As Integer, Optional Title As String = "Select folder", Optional StartFolder As String = "", Optional lhWnd As Long = 1) As String
 
-        Dim lhListID As Long
-
         Dim lngNF As Long
-
-        Dim lhCallBack As Long
-
-        Dim strBrowseForFolder As String
 
         Dim strPath As String
 
@@ -147,8 +141,6 @@ Module Browser
 
         Dim lngFlag As Long
         Dim lngCSIDL As Long
-
-        strBrowseForFolder = Title
 
         ' An empty start folder falls back to the application's own directory.
         If StartFolder = "" Then
@@ -166,7 +158,7 @@ Module Browser
             lngFlag = BIF_STATUSTEXT + BIF_BROWSEFORCOMPUTER
         End If
 
-        lngNF = BrowseForFolder(lngCSIDL, lngFlag, strFolder, strBrowseForFolder, lhWnd, strPath)
+        lngNF = BrowseForFolder(lngCSIDL, lngFlag, strFolder, Title, lhWnd, strPath)
 
         If lngNF = 0 Then
             GetPathString = strFolder

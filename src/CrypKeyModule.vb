@@ -75,7 +75,6 @@ Module CrypKeyModule
     Optional ByVal TrimString As Boolean = True) As String
         Dim DelimChar As String
         Dim UserString As String
-        Dim RetString As String
         Dim i As Long
         Dim j As Integer
 
